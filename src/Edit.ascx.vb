@@ -508,21 +508,21 @@ Partial Class Edit
                 ' These three strings must match exactly the values saved by UpdateDisplayStyle. A
                 ' stored value that matches none of them falls through to Case Else and shows
                 ' Accordion as selected.
-                Select Case objDisplayStyles(0).DisplayStyleOption
+                Select Case objDisplayStyles(0).DisplayStyle
                     Case "Accordion"
-                        ddlDisplayStyle.Items.Add(objDisplayStyles(0).DisplayStyleOption & " - Selected")
+                        ddlDisplayStyle.Items.Add(objDisplayStyles(0).DisplayStyle & " - Selected")
                         ddlDisplayStyle.Items.Add("Tabs")
                         ddlDisplayStyle.Items.Add("'jShowOff' - Content Slider")
                         ddlDisplayStyle.SelectedIndex = 0
                     Case "Tabs"
                         ddlDisplayStyle.Items.Add("Accordion")
-                        ddlDisplayStyle.Items.Add(objDisplayStyles(0).DisplayStyleOption & " - Selected")
+                        ddlDisplayStyle.Items.Add(objDisplayStyles(0).DisplayStyle & " - Selected")
                         ddlDisplayStyle.Items.Add("'jShowOff' - Content Slider")
                         ddlDisplayStyle.SelectedIndex = 1
                     Case "'jShowOff' - Content Slider"
                         ddlDisplayStyle.Items.Add("Accordion")
                         ddlDisplayStyle.Items.Add("Tabs")
-                        ddlDisplayStyle.Items.Add(objDisplayStyles(0).DisplayStyleOption & " - Selected")
+                        ddlDisplayStyle.Items.Add(objDisplayStyles(0).DisplayStyle & " - Selected")
                         ddlDisplayStyle.SelectedIndex = 2
                     Case Else
                         ddlDisplayStyle.Items.Add("Accordion")
@@ -578,9 +578,9 @@ Partial Class Edit
                 ' from ddlDisplayStyle.Text, which for these items holds the same string as the
                 ' selected text.
                 If Right(ddlDisplayStyle.SelectedItem.Text, 11) = " - Selected" Then
-                    objDisplayStyle.DisplayStyleOption = Left(ddlDisplayStyle.SelectedItem.Text, ddlDisplayStyle.Text.Length - 11)
+                    objDisplayStyle.DisplayStyle = Left(ddlDisplayStyle.SelectedItem.Text, ddlDisplayStyle.Text.Length - 11)
                 Else
-                    objDisplayStyle.DisplayStyleOption = ddlDisplayStyle.SelectedItem.Text
+                    objDisplayStyle.DisplayStyle = ddlDisplayStyle.SelectedItem.Text
                 End If
 
                 objTabController.InsertDisplayStyle(objDisplayStyle)
@@ -588,7 +588,7 @@ Partial Class Edit
                 divDisplayInstructions.InnerHtml = ""
                 divDisplayInstructions.InnerHtml = Localization.GetString("DisplayStyleInstructions", LocalResourceFile) & _
                                                     Localization.GetString("DisplayStyleUpdate", LocalResourceFile) & _
-                                                    "<p><strong>" & objDisplayStyle.DisplayStyleOption & "</strong></p>" & _
+                                                    "<p><strong>" & objDisplayStyle.DisplayStyle & "</strong></p>" & _
                                                     "<p>" & objDisplayStyle.DisplayStyleNotes & "</p>"
 
                 ' The list is rebuilt so the " - Selected" marker moves to the newly chosen style.
