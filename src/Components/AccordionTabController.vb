@@ -57,8 +57,8 @@ Namespace Components
         End Function
 
         ''' <summary>
-        ''' Builds its list from the provider's GetTabs reader, so rows arrive in the same order as
-        ''' in GetTabs.
+        ''' Builds its list from the provider's GetTabsReverse reader, so rows arrive in the
+        ''' reverse of the GetTabs order.
         ''' </summary>
         Public Function GetTabsReverse(ByVal ModuleID As Integer) As AccordionTabs
 
@@ -67,7 +67,7 @@ Namespace Components
                 'Grab the records from the database
                 Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
                 Dim colTabs As New AccordionTabs
-                Dim TabReader As System.Data.IDataReader = ap.GetTabs(ModuleID)
+                Dim TabReader As System.Data.IDataReader = ap.GetTabsReverse(ModuleID)
 
                 'Loop through results, populate the AccordionTab object values and add it to the collection
                 While TabReader.Read

@@ -29,7 +29,7 @@ Public MustInherit Class DataProvider
     Public MustOverride Function GetDisplayStyles(ByVal ModuleID As Integer) As IDataReader
     Public MustOverride Function GetDisplayStyle(ByVal ModuleID As Integer, ByVal DisplayStyleID As Integer) As IDataReader
     Public MustOverride Sub AddDisplayStyle(ByVal ModuleID As Integer, ByVal DisplayStyle As String, ByVal DisplayStyleNotes As String)
-    Public MustOverride Sub ModifyDisplayStyle(ByVal ModuleID As Integer, ByVal DisplayStyleID As String, ByVal DisplayStyle As Integer, ByVal DisplayStyleNotes As String)
+    Public MustOverride Sub ModifyDisplayStyle(ByVal ModuleID As Integer, ByVal DisplayStyleID As Integer, ByVal DisplayStyle As String, ByVal DisplayStyleNotes As String)
     Public MustOverride Sub DeleteDisplayStyle(ByVal ModuleID As Integer, ByVal DisplayStyleID As Integer)
     Public MustOverride Sub DeleteAllDisplayStyles(ByVal ModuleID As Integer)
 #End Region

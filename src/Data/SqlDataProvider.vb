@@ -212,7 +212,7 @@ Namespace Data
       End Try
     End Sub
 
-    Public Overrides Sub ModifyDisplayStyle(ByVal ModuleID As Integer, ByVal DisplayStyleID As String, ByVal DisplayStyle As Integer, ByVal DisplayStyleNotes As String)
+    Public Overrides Sub ModifyDisplayStyle(ByVal ModuleID As Integer, ByVal DisplayStyleID As Integer, ByVal DisplayStyle As String, ByVal DisplayStyleNotes As String)
       Try
         SqlHelper.ExecuteNonQuery(ConnectionString, NamePrefix & "UpdateDisplayStyle", ModuleID, DisplayStyleID, DisplayStyle, DisplayStyleNotes)
       Catch ex As Exception
