@@ -44,7 +44,7 @@ Public Class Browser
             If name Is Nothing OrElse type = "submit" OrElse (type = "checkbox" AndAlso Not input.Value.Contains("checked")) Then Continue For
             form(name) = If(type = "checkbox", "on", If(Attribute(input.Value, "value"), ""))
         Next
-        For Each area As Match In Regex.Matches(Html, "<textarea[^>]*name=""([^""]+)""[^>]*>\n?(.*?)</textarea>", RegexOptions.Singleline)
+        For Each area As Match In Regex.Matches(Html, "<textarea[^>]*name=""([^""]+)""[^>]*>(?:\r?\n)?(.*?)</textarea>", RegexOptions.Singleline)
             form(area.Groups(1).Value) = WebUtility.HtmlDecode(area.Groups(2).Value)
         Next
         For Each list As Match In Regex.Matches(Html, "<select[^>]*name=""([^""]+)""[^>]*>(.*?)</select>", RegexOptions.Singleline)
@@ -60,14 +60,14 @@ Public Class Browser
     Public Sub PostBack(ByVal controlId As String, ParamArray changes As String())
         Dim form As Dictionary(Of String, String) = Fields()
         For i As Integer = 0 To changes.Length - 1 Step 2
-            Dim name As String = FieldName(form, changes(i))
+            Dim name As String = If(FieldName(form, changes(i)), "Module$" & changes(i))
             If changes(i + 1) Is Nothing Then form.Remove(name) Else form(name) = changes(i + 1)
         Next
-        Dim target As String = If(FieldName(form, controlId), "Module$" & controlId)
-        If Regex.IsMatch(Html, "type=""submit""[^>]*name=""" & Regex.Escape(target) & """") Then
-            form(target) = "submit"
+        Dim button As Match = Regex.Match(Html, "type=""submit"" name=""([^""]*\b" & controlId & ")""")
+        If button.Success Then
+            form(button.Groups(1).Value) = "submit"
         Else
-            form("__EVENTTARGET") = target
+            form("__EVENTTARGET") = If(FieldName(form, controlId), "Module$" & controlId)
         End If
         Answer(Client.PostAsync(Url, New FormUrlEncodedContent(form)).Result)
     End Sub
