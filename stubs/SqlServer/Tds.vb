@@ -145,11 +145,13 @@ Module Tds
                 r.ReadByte()
                 Dim bytes As Byte() = r.ReadBytes(r.ReadByte())
                 If bytes.Length = 0 Then Return Nothing
-                Dim number As Long = 0
-                For i As Integer = bytes.Length - 1 To 0 Step -1
-                    number = number * 256 + bytes(i)
-                Next
-                If bytes.Length = 4 Then number = BitConverter.ToInt32(bytes, 0)
+                Dim number As Long
+                Select Case bytes.Length
+                    Case 1 : number = bytes(0)
+                    Case 2 : number = BitConverter.ToInt16(bytes, 0)
+                    Case 4 : number = BitConverter.ToInt32(bytes, 0)
+                    Case Else : number = BitConverter.ToInt64(bytes, 0)
+                End Select
                 If type = &H68 Then Return number <> 0
                 Return number
             Case &H38 : Return CLng(r.ReadInt32())
