@@ -40,6 +40,9 @@ Public Class ControllerTests
         Dim changed As AccordionTab = controller.GetTab(moduleId, tab.ItemID)
         Assert.Equal({"first", tab.ContentOfTab}, {changed.TitleOfTab, changed.ContentOfTab})
         Assert.False(changed.IsVisible)
+        ' A write that the database refuses is reported, not dropped.
+        Assert.Throws(Of System.Data.SqlClient.SqlException)(Sub() controller.ModifyTab(New AccordionTab With {.ModuleID = moduleId, .ItemID = tab.ItemID, .ContentOfTab = "no title"}))
+        Assert.Throws(Of System.Data.SqlClient.SqlException)(Sub() controller.InsertTab(New AccordionTab With {.ModuleID = moduleId, .ContentOfTab = "no title"}))
 
         controller.ModifyTabSortOrder(New AccordionTab With {.ModuleID = moduleId, .ItemID = tab.ItemID, .SortOrder = 0})
         Assert.Equal({"first", "two"}, Titles(controller.GetTabs(moduleId)))

@@ -6,8 +6,8 @@ Imports System.Web
 Namespace Components
 
     ''' <summary>
-    ''' Each call opens its own SqlDataProvider. Every failure is swallowed, so reads return Nothing
-    ''' and writes return without notice. Callers must check for Nothing.
+    ''' Each call opens its own SqlDataProvider and closes the readers it gets. A failed read
+    ''' returns Nothing, and callers must check for Nothing; a failed write throws.
     ''' </summary>
     Public Class AccordionTabController
         Inherits DotNetNuke.Entities.Modules.PortalModuleBase
@@ -25,27 +25,28 @@ Namespace Components
                 'Grab the records from the database
                 Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
                 Dim colTabs As New AccordionTabs
-                Dim TabReader As System.Data.IDataReader = ap.GetTabs(ModuleID)
+                Using TabReader As System.Data.IDataReader = ap.GetTabs(ModuleID)
 
-                'Loop through results, populate the AccordionTab object values and add it to the collection
-                While TabReader.Read
-                    Dim TabToAdd As New AccordionTab
-                    ' Columns are read by position: 0 ModuleID, 1 ItemID, 2 title, 3 content, 4
-                    ' visibility, 5 sort order. The stored query must keep that order.
-                    TabToAdd.ModuleID = TabReader.GetValue(0)
-                    TabToAdd.ItemID = TabReader.GetValue(1)
-                    TabToAdd.TitleOfTab = TabReader.GetValue(2)
-                    TabToAdd.ContentOfTab = TabReader.GetValue(3)
-                    TabToAdd.IsVisible = TabReader.GetValue(4)
-                    ' Only the sort order is checked for null. A null in columns 0 to 4 fails the
-                    ' conversion, and the whole call returns Nothing.
-                    If IsDBNull(TabReader.GetValue(5)) = False Then
-                        TabToAdd.SortOrder = TabReader.GetValue(5)
-                    Else
-                        TabToAdd.SortOrder = 0
-                    End If
-                    colTabs.Add(TabToAdd)
-                End While
+                    'Loop through results, populate the AccordionTab object values and add it to the collection
+                    While TabReader.Read
+                        Dim TabToAdd As New AccordionTab
+                        ' Columns are read by position: 0 ModuleID, 1 ItemID, 2 title, 3 content, 4
+                        ' visibility, 5 sort order. The stored query must keep that order.
+                        TabToAdd.ModuleID = TabReader.GetValue(0)
+                        TabToAdd.ItemID = TabReader.GetValue(1)
+                        TabToAdd.TitleOfTab = TabReader.GetValue(2)
+                        TabToAdd.ContentOfTab = TabReader.GetValue(3)
+                        TabToAdd.IsVisible = TabReader.GetValue(4)
+                        ' Only the sort order is checked for null. A null in columns 0 to 4 fails the
+                        ' conversion, and the whole call returns Nothing.
+                        If IsDBNull(TabReader.GetValue(5)) = False Then
+                            TabToAdd.SortOrder = TabReader.GetValue(5)
+                        Else
+                            TabToAdd.SortOrder = 0
+                        End If
+                        colTabs.Add(TabToAdd)
+                    End While
+                End Using
                 Return colTabs
 
             Catch ex As Exception
@@ -67,23 +68,24 @@ Namespace Components
                 'Grab the records from the database
                 Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
                 Dim colTabs As New AccordionTabs
-                Dim TabReader As System.Data.IDataReader = ap.GetTabsReverse(ModuleID)
+                Using TabReader As System.Data.IDataReader = ap.GetTabsReverse(ModuleID)
 
-                'Loop through results, populate the AccordionTab object values and add it to the collection
-                While TabReader.Read
-                    Dim TabToAdd As New AccordionTab
-                    TabToAdd.ModuleID = TabReader.GetValue(0)
-                    TabToAdd.ItemID = TabReader.GetValue(1)
-                    TabToAdd.TitleOfTab = TabReader.GetValue(2)
-                    TabToAdd.ContentOfTab = TabReader.GetValue(3)
-                    TabToAdd.IsVisible = TabReader.GetValue(4)
-                    If IsDBNull(TabReader.GetValue(5)) = False Then
-                        TabToAdd.SortOrder = TabReader.GetValue(5)
-                    Else
-                        TabToAdd.SortOrder = 0
-                    End If
-                    colTabs.Add(TabToAdd)
-                End While
+                    'Loop through results, populate the AccordionTab object values and add it to the collection
+                    While TabReader.Read
+                        Dim TabToAdd As New AccordionTab
+                        TabToAdd.ModuleID = TabReader.GetValue(0)
+                        TabToAdd.ItemID = TabReader.GetValue(1)
+                        TabToAdd.TitleOfTab = TabReader.GetValue(2)
+                        TabToAdd.ContentOfTab = TabReader.GetValue(3)
+                        TabToAdd.IsVisible = TabReader.GetValue(4)
+                        If IsDBNull(TabReader.GetValue(5)) = False Then
+                            TabToAdd.SortOrder = TabReader.GetValue(5)
+                        Else
+                            TabToAdd.SortOrder = 0
+                        End If
+                        colTabs.Add(TabToAdd)
+                    End While
+                End Using
                 Return colTabs
 
             Catch ex As Exception
@@ -105,24 +107,25 @@ Namespace Components
                 'Grab the records from the database
                 Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
                 Dim itmTab As New AccordionTab
-                Dim TabReader As System.Data.IDataReader = ap.GetSingleTab(ModuleID, ItemID)
+                Using TabReader As System.Data.IDataReader = ap.GetSingleTab(ModuleID, ItemID)
 
-                'Populate the AccordionTab object values if a record was found
-                If TabReader.Read Then
-                    itmTab.ModuleID = TabReader.GetValue(0)
-                    itmTab.ItemID = TabReader.GetValue(1)
-                    itmTab.TitleOfTab = TabReader.GetValue(2)
-                    itmTab.ContentOfTab = TabReader.GetValue(3)
-                    itmTab.IsVisible = TabReader.GetValue(4)
-                    If IsDBNull(TabReader.GetValue(5)) = False Then
-                        itmTab.SortOrder = TabReader.GetValue(5)
+                    'Populate the AccordionTab object values if a record was found
+                    If TabReader.Read Then
+                        itmTab.ModuleID = TabReader.GetValue(0)
+                        itmTab.ItemID = TabReader.GetValue(1)
+                        itmTab.TitleOfTab = TabReader.GetValue(2)
+                        itmTab.ContentOfTab = TabReader.GetValue(3)
+                        itmTab.IsVisible = TabReader.GetValue(4)
+                        If IsDBNull(TabReader.GetValue(5)) = False Then
+                            itmTab.SortOrder = TabReader.GetValue(5)
+                        Else
+                            itmTab.SortOrder = 0
+                        End If
+                        Return itmTab
                     Else
-                        itmTab.SortOrder = 0
+                        Return Nothing
                     End If
-                    Return itmTab
-                Else
-                    Return Nothing
-                End If
+                End Using
 
             Catch ex As Exception
 
@@ -140,6 +143,7 @@ Namespace Components
                 TabDel.DeleteTab(ModuleID, ItemID)
 
             Catch ex As Exception
+                Throw
             End Try
 
         End Sub
@@ -155,6 +159,7 @@ Namespace Components
                 TabsDel.DeleteAllTabs(ModuleID)
 
             Catch ex As Exception
+                Throw
             End Try
 
         End Sub
@@ -171,6 +176,7 @@ Namespace Components
                 TabMod.InsertTab(TabToInsert.ModuleID, TabToInsert.TitleOfTab, TabToInsert.ContentOfTab, TabToInsert.IsVisible, TabToInsert.SortOrder)
 
             Catch ex As Exception
+                Throw
             End Try
 
         End Sub
@@ -183,6 +189,7 @@ Namespace Components
                 TabMod.ModifyTab(TabToModify.ModuleID, TabToModify.ItemID, TabToModify.TitleOfTab, TabToModify.ContentOfTab, TabToModify.IsVisible, TabToModify.SortOrder)
 
             Catch ex As Exception
+                Throw
             End Try
 
         End Sub
@@ -198,6 +205,7 @@ Namespace Components
                 TabMod.ModifyTabSortOrder(TabToModify.ModuleID, TabToModify.ItemID, TabToModify.SortOrder)
 
             Catch ex As Exception
+                Throw
             End Try
 
         End Sub
@@ -215,20 +223,21 @@ Namespace Components
 
                 Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
                 Dim colDisplayStyles As New DisplayStyles
-                Dim itmReader As System.Data.IDataReader = ap.GetDisplayStyles(ModuleID)
+                Using itmReader As System.Data.IDataReader = ap.GetDisplayStyles(ModuleID)
 
-                While itmReader.Read()
-                    Dim itmToAdd As New DisplayStyle
-                    itmToAdd.ModuleID = itmReader.GetValue(0)
-                    itmToAdd.DisplayStyleID = itmReader.GetValue(1)
-                    itmToAdd.DisplayStyle = itmReader.GetValue(2)
-                    If IsDBNull(itmReader.GetValue(3)) = False Then
-                        itmToAdd.DisplayStyleNotes = itmReader.GetValue(3)
-                    Else
-                        itmToAdd.DisplayStyleNotes = ""
-                    End If
-                    colDisplayStyles.Add(itmToAdd)
-                End While
+                    While itmReader.Read()
+                        Dim itmToAdd As New DisplayStyle
+                        itmToAdd.ModuleID = itmReader.GetValue(0)
+                        itmToAdd.DisplayStyleID = itmReader.GetValue(1)
+                        itmToAdd.DisplayStyle = itmReader.GetValue(2)
+                        If IsDBNull(itmReader.GetValue(3)) = False Then
+                            itmToAdd.DisplayStyleNotes = itmReader.GetValue(3)
+                        Else
+                            itmToAdd.DisplayStyleNotes = ""
+                        End If
+                        colDisplayStyles.Add(itmToAdd)
+                    End While
+                End Using
                 Return colDisplayStyles
 
             Catch ex As Exception
@@ -249,21 +258,22 @@ Namespace Components
 
                 Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
                 Dim itmToRetrieve As New DisplayStyle
-                Dim itmReader As System.Data.IDataReader = ap.GetDisplayStyle(ModuleID, DisplayStyleID)
+                Using itmReader As System.Data.IDataReader = ap.GetDisplayStyle(ModuleID, DisplayStyleID)
 
-                If itmReader.Read() Then
-                    itmToRetrieve.ModuleID = itmReader.GetValue(0)
-                    itmToRetrieve.DisplayStyleID = itmReader.GetValue(1)
-                    itmToRetrieve.DisplayStyle = itmReader.GetValue(2)
-                    If IsDBNull(itmReader.GetValue(3)) = False Then
-                        itmToRetrieve.DisplayStyleNotes = itmReader.GetValue(3)
+                    If itmReader.Read() Then
+                        itmToRetrieve.ModuleID = itmReader.GetValue(0)
+                        itmToRetrieve.DisplayStyleID = itmReader.GetValue(1)
+                        itmToRetrieve.DisplayStyle = itmReader.GetValue(2)
+                        If IsDBNull(itmReader.GetValue(3)) = False Then
+                            itmToRetrieve.DisplayStyleNotes = itmReader.GetValue(3)
+                        Else
+                            itmToRetrieve.DisplayStyleNotes = ""
+                        End If
+                        Return itmToRetrieve
                     Else
-                        itmToRetrieve.DisplayStyleNotes = ""
+                        Return Nothing
                     End If
-                    Return itmToRetrieve
-                Else
-                    Return Nothing
-                End If
+                End Using
             Catch ex As Exception
 
                 Return Nothing
@@ -283,6 +293,7 @@ Namespace Components
                 ap.AddDisplayStyle(DisplayStyleToInsert.ModuleID, DisplayStyleToInsert.DisplayStyle, DisplayStyleToInsert.DisplayStyleNotes)
 
             Catch ex As Exception
+                Throw
             End Try
 
         End Sub
@@ -295,6 +306,7 @@ Namespace Components
                 ap.ModifyDisplayStyle(DisplayStyleToUpdate.ModuleID, DisplayStyleToUpdate.DisplayStyleID, DisplayStyleToUpdate.DisplayStyle, DisplayStyleToUpdate.DisplayStyleNotes)
 
             Catch ex As Exception
+                Throw
             End Try
 
         End Sub
@@ -310,6 +322,7 @@ Namespace Components
                 ap.DeleteDisplayStyle(DisplayStyleToDelete.ModuleID, DisplayStyleToDelete.DisplayStyleID)
 
             Catch ex As Exception
+                Throw
             End Try
 
         End Sub
@@ -322,6 +335,7 @@ Namespace Components
                 ap.DeleteAllDisplayStyles(ModuleID)
 
             Catch ex As Exception
+                Throw
             End Try
 
         End Sub

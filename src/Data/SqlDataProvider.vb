@@ -152,10 +152,11 @@ Namespace Data
 
     Public Overrides Sub ModifyTab(ByVal ModuleID As Integer, ByVal ItemID As Integer, ByVal TitleOfTab As String, ByVal ContentsOfTab As String, ByVal IsVisible As Boolean, ByVal SortOrder As Integer)
       Try
-        ' Any exception is discarded here, so callers cannot tell whether the write took effect.
+        ' Any exception is passed on to the caller, so a failed write is not taken for a saved one.
         ' The other writes below behave the same way.
         SqlHelper.ExecuteNonQuery(ConnectionString, NamePrefix & "ModifyTab", ModuleID, ItemID, TitleOfTab, ContentsOfTab, IsVisible, SortOrder)
       Catch ex As Exception
+        Throw
       End Try
     End Sub
 
@@ -163,6 +164,7 @@ Namespace Data
       Try
         SqlHelper.ExecuteNonQuery(ConnectionString, NamePrefix & "ModifyTabSortOrder", ModuleID, ItemID, SortOrder)
       Catch ex As Exception
+        Throw
       End Try
     End Sub
 
@@ -170,6 +172,7 @@ Namespace Data
       Try
         SqlHelper.ExecuteNonQuery(ConnectionString, NamePrefix & "InsertTab", ModuleID, TitleOfTab, ContentsOfTab, IsVisible, SortOrder)
       Catch ex As Exception
+        Throw
       End Try
     End Sub
 
@@ -177,6 +180,7 @@ Namespace Data
       Try
         SqlHelper.ExecuteNonQuery(ConnectionString, NamePrefix & "DeleteTab", ModuleID, ItemID)
       Catch ex As Exception
+        Throw
       End Try
     End Sub
 
@@ -184,6 +188,7 @@ Namespace Data
       Try
         SqlHelper.ExecuteNonQuery(ConnectionString, NamePrefix & "DeleteAllTabs", ModuleID)
       Catch ex As Exception
+        Throw
       End Try
     End Sub
 
@@ -209,6 +214,7 @@ Namespace Data
       Try
         SqlHelper.ExecuteNonQuery(ConnectionString, NamePrefix & "InsertDisplayStyle", ModuleID, DisplayStyle, DisplayStyleNotes)
       Catch ex As Exception
+        Throw
       End Try
     End Sub
 
@@ -216,6 +222,7 @@ Namespace Data
       Try
         SqlHelper.ExecuteNonQuery(ConnectionString, NamePrefix & "UpdateDisplayStyle", ModuleID, DisplayStyleID, DisplayStyle, DisplayStyleNotes)
       Catch ex As Exception
+        Throw
       End Try
     End Sub
 
@@ -223,6 +230,7 @@ Namespace Data
       Try
         SqlHelper.ExecuteNonQuery(ConnectionString, NamePrefix & "DeleteDisplayStyle", ModuleID, DisplayStyleID)
       Catch ex As Exception
+        Throw
       End Try
     End Sub
 
@@ -230,6 +238,7 @@ Namespace Data
       Try
         SqlHelper.ExecuteNonQuery(ConnectionString, NamePrefix & "DeleteAllDisplayStyles", ModuleID)
       Catch ex As Exception
+        Throw
       End Try
     End Sub
 
