@@ -363,9 +363,9 @@ Partial Class Edit
             panelJQueryCode.Controls.Clear()
 
             ' The script rebuilds the hidden field from scratch on every drop. It numbers the
-            ' '.SortedItem' elements 1, 2, 3 in page order, so the saved positions always start at
-            ' 1 with no gaps. ClientID is inserted so the selectors match the IDs that ASP.NET
-            ' actually renders.
+            ' '.SortedItem' elements 1, 2, 3 in page order, the dropdown's items included, and
+            ' UpdateSortOrder saves positions from 1 with no gaps. ClientID is inserted so the
+            ' selectors match the IDs that ASP.NET actually renders.
             panelJQueryCode.Controls().Add(New LiteralControl("<script type='text/javascript'>" & _
                                             "$('#dnnEditTabs').dnnPanels({cookieDays: 0,cookieMilleseconds: 0});" & _
                                             "$('#" & listCurrentTabs.ClientID & "').sortable();" & _
@@ -418,15 +418,16 @@ Partial Class Edit
 
             ' Each entry is "ItemID:position". With 3 panels, 6 entries means both lists were
             ' collected: the first 3 follow the dropdown and the last 3 follow the dragged order
-            ' in the bulleted list. 3 entries means only the bulleted list was collected. Any
-            ' other count saves nothing and shows an error.
+            ' in the bulleted list, numbered on from 4, so they are saved as 1, 2, 3 in their
+            ' order. 3 entries means only the bulleted list was collected. Any other count saves
+            ' nothing and shows an error.
             If aryResults.Count = (listCurrentTabs.Items.Count * 2) Then
                 'Use the second half of the returned entries.
                 Dim iSortedList As IEnumerable(Of String) = aryResults.Skip(listCurrentTabs.Items.Count)
                 Dim objAccordionTab As AccordionTab
                 For Each ID As String In iSortedList
                     objAccordionTab = objAccordionTabController.GetTab(TabModuleId, ID.Split(":")(0))
-                    objAccordionTab.SortOrder = Int(ID.Split(":")(1))
+                    objAccordionTab.SortOrder = intSortOrder
                     objAccordionTabController.ModifyTabSortOrder(objAccordionTab)
                     intSortOrder = intSortOrder + 1
                 Next

@@ -95,9 +95,11 @@ Public Class EditTests
         Assert.Equal({"three", "one", "two"}, Titles())
         Assert.Equal({1, 2, 3}, Stored().Select(Function(t) t.SortOrder))
 
-        ' Where the dropdown's items are collected too, the second half follows the dragged list.
-        page.PostBack("cmdUpdateSort", "txtSortedResults", String.Format("{2}:1|{0}:2|{1}:3|{1}:1|{2}:2|{0}:3|", ids(0), ids(1), ids(2)))
+        ' Where the dropdown's items are collected too, the second half follows the dragged list,
+        ' its count running on from 4; it is saved from 1.
+        page.PostBack("cmdUpdateSort", "txtSortedResults", String.Format("{2}:1|{0}:2|{1}:3|{1}:4|{2}:5|{0}:6|", ids(0), ids(1), ids(2)))
         Assert.Equal({"two", "three", "one"}, Titles())
+        Assert.Equal({1, 2, 3}, Stored().Select(Function(t) t.SortOrder))
         Assert.Matches("<ul id=""Module_listCurrentTabs"">\s*<li[^>]*>two</li>", page.Html)
     End Sub
 
