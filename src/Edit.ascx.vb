@@ -159,7 +159,8 @@ Partial Class Edit
 
             objTab.ModuleID = TabModuleId
             ' Titles and content are saved HTML-encoded, and every place that reads them back
-            ' calls HtmlDecode. Encoding and decoding must be changed together.
+            ' calls HtmlDecode, but for the slider's title attribute, which keeps the encoded
+            ' form. Encoding and decoding must be changed together.
             objTab.TitleOfTab = Me.Server.HtmlEncode(Trim(txtNewTabTitle.Text))
             txtNewTabContent.HtmlEncode = False
             objTab.ContentOfTab = Me.Server.HtmlEncode(Trim(txtNewTabContent.Text))
