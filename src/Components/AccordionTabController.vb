@@ -23,9 +23,9 @@ Namespace Components
             Try
 
                 'Grab the records from the database
-                Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
                 Dim colTabs As New AccordionTabs
-                Using TabReader As System.Data.IDataReader = ap.GetTabs(ModuleID)
+                Using TabReader As System.Data.IDataReader = objDataProvider.GetTabs(ModuleID)
 
                     'Loop through results, populate the AccordionTab object values and add it to the collection
                     While TabReader.Read
@@ -66,9 +66,9 @@ Namespace Components
             Try
 
                 'Grab the records from the database
-                Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
                 Dim colTabs As New AccordionTabs
-                Using TabReader As System.Data.IDataReader = ap.GetTabsReverse(ModuleID)
+                Using TabReader As System.Data.IDataReader = objDataProvider.GetTabsReverse(ModuleID)
 
                     'Loop through results, populate the AccordionTab object values and add it to the collection
                     While TabReader.Read
@@ -105,9 +105,9 @@ Namespace Components
             Try
 
                 'Grab the records from the database
-                Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
                 Dim itmTab As New AccordionTab
-                Using TabReader As System.Data.IDataReader = ap.GetSingleTab(ModuleID, ItemID)
+                Using TabReader As System.Data.IDataReader = objDataProvider.GetSingleTab(ModuleID, ItemID)
 
                     'Populate the AccordionTab object values if a record was found
                     If TabReader.Read Then
@@ -139,8 +139,8 @@ Namespace Components
 
             Try
 
-                Dim TabDel As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
-                TabDel.DeleteTab(ModuleID, ItemID)
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                objDataProvider.DeleteTab(ModuleID, ItemID)
 
             Catch ex As Exception
                 Throw
@@ -155,8 +155,8 @@ Namespace Components
 
             Try
 
-                Dim TabsDel As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
-                TabsDel.DeleteAllTabs(ModuleID)
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                objDataProvider.DeleteAllTabs(ModuleID)
 
             Catch ex As Exception
                 Throw
@@ -172,8 +172,8 @@ Namespace Components
 
             Try
 
-                Dim TabMod As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
-                TabMod.InsertTab(TabToInsert.ModuleID, TabToInsert.TitleOfTab, TabToInsert.ContentOfTab, TabToInsert.IsVisible, TabToInsert.SortOrder)
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                objDataProvider.InsertTab(TabToInsert.ModuleID, TabToInsert.TitleOfTab, TabToInsert.ContentOfTab, TabToInsert.IsVisible, TabToInsert.SortOrder)
 
             Catch ex As Exception
                 Throw
@@ -185,8 +185,8 @@ Namespace Components
 
             Try
 
-                Dim TabMod As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
-                TabMod.ModifyTab(TabToModify.ModuleID, TabToModify.ItemID, TabToModify.TitleOfTab, TabToModify.ContentOfTab, TabToModify.IsVisible, TabToModify.SortOrder)
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                objDataProvider.ModifyTab(TabToModify.ModuleID, TabToModify.ItemID, TabToModify.TitleOfTab, TabToModify.ContentOfTab, TabToModify.IsVisible, TabToModify.SortOrder)
 
             Catch ex As Exception
                 Throw
@@ -201,8 +201,8 @@ Namespace Components
 
             Try
 
-                Dim TabMod As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
-                TabMod.ModifyTabSortOrder(TabToModify.ModuleID, TabToModify.ItemID, TabToModify.SortOrder)
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                objDataProvider.ModifyTabSortOrder(TabToModify.ModuleID, TabToModify.ItemID, TabToModify.SortOrder)
 
             Catch ex As Exception
                 Throw
@@ -221,9 +221,9 @@ Namespace Components
 
             Try
 
-                Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
                 Dim colDisplayStyles As New DisplayStyles
-                Using itmReader As System.Data.IDataReader = ap.GetDisplayStyles(ModuleID)
+                Using itmReader As System.Data.IDataReader = objDataProvider.GetDisplayStyles(ModuleID)
 
                     While itmReader.Read()
                         Dim itmToAdd As New DisplayStyle
@@ -256,9 +256,9 @@ Namespace Components
 
             Try
 
-                Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
                 Dim itmToRetrieve As New DisplayStyle
-                Using itmReader As System.Data.IDataReader = ap.GetDisplayStyle(ModuleID, DisplayStyleID)
+                Using itmReader As System.Data.IDataReader = objDataProvider.GetDisplayStyle(ModuleID, DisplayStyleID)
 
                     If itmReader.Read() Then
                         itmToRetrieve.ModuleID = itmReader.GetValue(0)
@@ -289,8 +289,8 @@ Namespace Components
 
             Try
 
-                Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
-                ap.AddDisplayStyle(DisplayStyleToInsert.ModuleID, DisplayStyleToInsert.DisplayStyle, DisplayStyleToInsert.DisplayStyleNotes)
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                objDataProvider.AddDisplayStyle(DisplayStyleToInsert.ModuleID, DisplayStyleToInsert.DisplayStyle, DisplayStyleToInsert.DisplayStyleNotes)
 
             Catch ex As Exception
                 Throw
@@ -302,8 +302,8 @@ Namespace Components
 
             Try
 
-                Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
-                ap.ModifyDisplayStyle(DisplayStyleToUpdate.ModuleID, DisplayStyleToUpdate.DisplayStyleID, DisplayStyleToUpdate.DisplayStyle, DisplayStyleToUpdate.DisplayStyleNotes)
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                objDataProvider.ModifyDisplayStyle(DisplayStyleToUpdate.ModuleID, DisplayStyleToUpdate.DisplayStyleID, DisplayStyleToUpdate.DisplayStyle, DisplayStyleToUpdate.DisplayStyleNotes)
 
             Catch ex As Exception
                 Throw
@@ -318,8 +318,8 @@ Namespace Components
 
             Try
 
-                Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
-                ap.DeleteDisplayStyle(DisplayStyleToDelete.ModuleID, DisplayStyleToDelete.DisplayStyleID)
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                objDataProvider.DeleteDisplayStyle(DisplayStyleToDelete.ModuleID, DisplayStyleToDelete.DisplayStyleID)
 
             Catch ex As Exception
                 Throw
@@ -331,8 +331,8 @@ Namespace Components
 
             Try
 
-                Dim ap As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
-                ap.DeleteAllDisplayStyles(ModuleID)
+                Dim objDataProvider As New DotNetNuke.Modules.AccordionTabs.Data.SqlDataProvider
+                objDataProvider.DeleteAllDisplayStyles(ModuleID)
 
             Catch ex As Exception
                 Throw
