@@ -125,7 +125,7 @@ Namespace Data
       Try
         ' SqlHelper matches these values to the stored procedure's parameters by position, so the
         ' argument order must follow the procedure's parameter list.
-        Return CType(SqlHelper.ExecuteReader(ConnectionString, NamePrefix & "GetTabs", ModuleID), SqlDataReader)
+        Return SqlHelper.ExecuteReader(ConnectionString, NamePrefix & "GetTabs", ModuleID)
       Catch ex As Exception
         'fail gracefully
         Return Nothing
@@ -134,7 +134,7 @@ Namespace Data
 
     Public Overrides Function GetTabsReverse(ByVal ModuleID As Integer) As IDataReader
       Try
-        Return CType(SqlHelper.ExecuteReader(ConnectionString, NamePrefix & "GetTabsReverse", ModuleID), SqlDataReader)
+        Return SqlHelper.ExecuteReader(ConnectionString, NamePrefix & "GetTabsReverse", ModuleID)
       Catch ex As Exception
         'fail gracefully
         Return Nothing
@@ -143,7 +143,7 @@ Namespace Data
 
     Public Overrides Function GetSingleTab(ByVal ModuleID As Integer, ByVal ItemID As Integer) As IDataReader
       Try
-        Return CType(SqlHelper.ExecuteReader(ConnectionString, NamePrefix & "GetSingleTab", ModuleID, ItemID), SqlDataReader)
+        Return SqlHelper.ExecuteReader(ConnectionString, NamePrefix & "GetSingleTab", ModuleID, ItemID)
       Catch ex As Exception
         'fail gracefully
         Return Nothing
@@ -194,7 +194,7 @@ Namespace Data
 
     Public Overrides Function GetDisplayStyles(ByVal ModuleID As Integer) As IDataReader
       Try
-        Return CType(SqlHelper.ExecuteReader(ConnectionString, NamePrefix & "GetDisplayStyles", ModuleID), SqlDataReader)
+        Return SqlHelper.ExecuteReader(ConnectionString, NamePrefix & "GetDisplayStyles", ModuleID)
       Catch ex As Exception
         'fail gracefully
         Return Nothing
@@ -203,7 +203,7 @@ Namespace Data
 
     Public Overrides Function GetDisplayStyle(ByVal ModuleID As Integer, ByVal DisplayStyleID As Integer) As IDataReader
       Try
-        Return CType(SqlHelper.ExecuteReader(ConnectionString, NamePrefix & "GetDisplayStyle", ModuleID, DisplayStyleID), SqlDataReader)
+        Return SqlHelper.ExecuteReader(ConnectionString, NamePrefix & "GetDisplayStyle", ModuleID, DisplayStyleID)
       Catch ex As Exception
         'fail gracefully
         Return Nothing
