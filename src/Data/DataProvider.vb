@@ -19,7 +19,7 @@ Public MustInherit Class DataProvider
     Public MustOverride Function GetTabs(ByVal ModuleID As Integer) As IDataReader
     Public MustOverride Function GetTabsReverse(ByVal ModuleID As Integer) As IDataReader
     Public MustOverride Function GetSingleTab(ByVal ModuleID As Integer, ByVal ItemID As Integer) As IDataReader
-    Public MustOverride Sub ModifyTab(ByVal ModuleID As Integer, ByVal ItemID As Integer, ByVal TitleOfTab As String, ByVal ContentsOfTab As String, ByVal IsVisible As Boolean, ByVal SortOder As Integer)
+    Public MustOverride Sub ModifyTab(ByVal ModuleID As Integer, ByVal ItemID As Integer, ByVal TitleOfTab As String, ByVal ContentsOfTab As String, ByVal IsVisible As Boolean, ByVal SortOrder As Integer)
     Public MustOverride Sub ModifyTabSortOrder(ByVal ModuleID As Integer, ByVal ItemID As Integer, ByVal SortOrder As Integer)
     Public MustOverride Sub InsertTab(ByVal ModuleID As Integer, ByVal TitleOfTab As String, ByVal ContentsOfTab As String, ByVal IsVisible As Boolean, ByVal SortOrder As Integer)
     Public MustOverride Sub DeleteTab(ByVal ModuleID As Integer, ByVal ItemID As Integer)
