@@ -266,7 +266,7 @@ Partial Class Edit
         Try
             If Not IsNothing(lstCurrentTabs.SelectedItem) Then
                 Dim objAccordionTabController As New AccordionTabController()
-                Dim objTab As New AccordionTab
+                Dim objTab As AccordionTab
 
                 objTab = objAccordionTabController.GetTab(TabModuleId, lstCurrentTabs.SelectedItem.Value)
                 txtExistingTabTitle.Text = Me.Server.HtmlDecode(objTab.TitleOfTab)
@@ -293,7 +293,7 @@ Partial Class Edit
             ' item 0 when nothing is selected.
             If lstCurrentTabs.Items.Count > 0 And IsNothing(lstCurrentTabs.SelectedItem) Then
                 Dim objAccordionTabController As New AccordionTabController()
-                Dim objTab As New AccordionTab
+                Dim objTab As AccordionTab
 
                 objTab = objAccordionTabController.GetTab(TabModuleId, lstCurrentTabs.Items(0).Value)
                 txtExistingTabTitle.Text = Me.Server.HtmlDecode(objTab.TitleOfTab)
@@ -306,7 +306,7 @@ Partial Class Edit
                 objAccordionTabController = Nothing
             ElseIf Not IsNothing(lstCurrentTabs.SelectedItem) Then
                 Dim objAccordionTabController As New AccordionTabController()
-                Dim objTab As New AccordionTab
+                Dim objTab As AccordionTab
 
                 objTab = objAccordionTabController.GetTab(TabModuleId, lstCurrentTabs.SelectedItem.Value)
                 txtExistingTabTitle.Text = Me.Server.HtmlDecode(objTab.TitleOfTab)
