@@ -1,6 +1,5 @@
 Imports System
 Imports System.Data
-Imports System.Data.SqlClient
 
 Imports Microsoft.ApplicationBlocks.Data
 
